@@ -1,0 +1,239 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmLizenzUser
+    Inherits System.Windows.Forms.Form
+
+    'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Wird vom Windows Form-Designer benötigt.
+    Private components As System.ComponentModel.IContainer
+
+    'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
+    'Das Bearbeiten ist mit dem Windows Form-Designer möglich.
+    'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.gboLizenznehmer = New System.Windows.Forms.GroupBox()
+        Me.tboEmailAddress = New System.Windows.Forms.TextBox()
+        Me.lblEmailAddress = New System.Windows.Forms.Label()
+        Me.tboOrt = New System.Windows.Forms.TextBox()
+        Me.lblOrt = New System.Windows.Forms.Label()
+        Me.tboLizenznehmer = New System.Windows.Forms.TextBox()
+        Me.lblLizenznehmer = New System.Windows.Forms.Label()
+        Me.btnCancel = New System.Windows.Forms.Button()
+        Me.ofdLicense = New System.Windows.Forms.OpenFileDialog()
+        Me.gboLizenzcode = New System.Windows.Forms.GroupBox()
+        Me.lblDemo = New System.Windows.Forms.Label()
+        Me.chkDemo = New System.Windows.Forms.CheckBox()
+        Me.lblGueltig = New System.Windows.Forms.Label()
+        Me.chkGueltig = New System.Windows.Forms.CheckBox()
+        Me.btnOrder = New System.Windows.Forms.Button()
+        Me.ttLicense = New System.Windows.Forms.ToolTip(Me.components)
+        Me.btnCheckHardwareLicense = New System.Windows.Forms.Button()
+        Me.gboLizenznehmer.SuspendLayout()
+        Me.gboLizenzcode.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'gboLizenznehmer
+        '
+        Me.gboLizenznehmer.Controls.Add(Me.tboEmailAddress)
+        Me.gboLizenznehmer.Controls.Add(Me.lblEmailAddress)
+        Me.gboLizenznehmer.Controls.Add(Me.tboOrt)
+        Me.gboLizenznehmer.Controls.Add(Me.lblOrt)
+        Me.gboLizenznehmer.Controls.Add(Me.tboLizenznehmer)
+        Me.gboLizenznehmer.Controls.Add(Me.lblLizenznehmer)
+        Me.gboLizenznehmer.Location = New System.Drawing.Point(13, 13)
+        Me.gboLizenznehmer.Name = "gboLizenznehmer"
+        Me.gboLizenznehmer.Size = New System.Drawing.Size(461, 101)
+        Me.gboLizenznehmer.TabIndex = 0
+        Me.gboLizenznehmer.TabStop = False
+        Me.gboLizenznehmer.Text = "Lizenznehmer"
+        '
+        'tboEmailAddress
+        '
+        Me.tboEmailAddress.BackColor = System.Drawing.Color.AliceBlue
+        Me.tboEmailAddress.Location = New System.Drawing.Point(97, 72)
+        Me.tboEmailAddress.Name = "tboEmailAddress"
+        Me.tboEmailAddress.ReadOnly = True
+        Me.tboEmailAddress.Size = New System.Drawing.Size(345, 20)
+        Me.tboEmailAddress.TabIndex = 5
+        '
+        'lblEmailAddress
+        '
+        Me.lblEmailAddress.AutoSize = True
+        Me.lblEmailAddress.Location = New System.Drawing.Point(7, 72)
+        Me.lblEmailAddress.Name = "lblEmailAddress"
+        Me.lblEmailAddress.Size = New System.Drawing.Size(77, 13)
+        Me.lblEmailAddress.TabIndex = 4
+        Me.lblEmailAddress.Text = "E-Mail-Adresse"
+        '
+        'tboOrt
+        '
+        Me.tboOrt.BackColor = System.Drawing.Color.AliceBlue
+        Me.tboOrt.Location = New System.Drawing.Point(97, 46)
+        Me.tboOrt.Name = "tboOrt"
+        Me.tboOrt.ReadOnly = True
+        Me.tboOrt.Size = New System.Drawing.Size(345, 20)
+        Me.tboOrt.TabIndex = 3
+        '
+        'lblOrt
+        '
+        Me.lblOrt.AutoSize = True
+        Me.lblOrt.Location = New System.Drawing.Point(7, 46)
+        Me.lblOrt.Name = "lblOrt"
+        Me.lblOrt.Size = New System.Drawing.Size(21, 13)
+        Me.lblOrt.TabIndex = 2
+        Me.lblOrt.Text = "Ort"
+        '
+        'tboLizenznehmer
+        '
+        Me.tboLizenznehmer.BackColor = System.Drawing.Color.AliceBlue
+        Me.tboLizenznehmer.Location = New System.Drawing.Point(97, 20)
+        Me.tboLizenznehmer.Name = "tboLizenznehmer"
+        Me.tboLizenznehmer.ReadOnly = True
+        Me.tboLizenznehmer.Size = New System.Drawing.Size(345, 20)
+        Me.tboLizenznehmer.TabIndex = 1
+        '
+        'lblLizenznehmer
+        '
+        Me.lblLizenznehmer.AutoSize = True
+        Me.lblLizenznehmer.Location = New System.Drawing.Point(7, 20)
+        Me.lblLizenznehmer.Name = "lblLizenznehmer"
+        Me.lblLizenznehmer.Size = New System.Drawing.Size(35, 13)
+        Me.lblLizenznehmer.TabIndex = 0
+        Me.lblLizenznehmer.Text = "Name"
+        '
+        'btnCancel
+        '
+        Me.btnCancel.Location = New System.Drawing.Point(337, 227)
+        Me.btnCancel.Name = "btnCancel"
+        Me.btnCancel.Size = New System.Drawing.Size(135, 25)
+        Me.btnCancel.TabIndex = 5
+        Me.btnCancel.Text = "S&chließen"
+        Me.btnCancel.UseVisualStyleBackColor = True
+        '
+        'gboLizenzcode
+        '
+        Me.gboLizenzcode.Controls.Add(Me.lblDemo)
+        Me.gboLizenzcode.Controls.Add(Me.chkDemo)
+        Me.gboLizenzcode.Controls.Add(Me.lblGueltig)
+        Me.gboLizenzcode.Controls.Add(Me.chkGueltig)
+        Me.gboLizenzcode.Location = New System.Drawing.Point(11, 120)
+        Me.gboLizenzcode.Name = "gboLizenzcode"
+        Me.gboLizenzcode.Size = New System.Drawing.Size(461, 78)
+        Me.gboLizenzcode.TabIndex = 1
+        Me.gboLizenzcode.TabStop = False
+        Me.gboLizenzcode.Text = "Lizenz"
+        '
+        'lblDemo
+        '
+        Me.lblDemo.AutoSize = True
+        Me.lblDemo.Location = New System.Drawing.Point(7, 46)
+        Me.lblDemo.Name = "lblDemo"
+        Me.lblDemo.Size = New System.Drawing.Size(79, 13)
+        Me.lblDemo.TabIndex = 13
+        Me.lblDemo.Text = "Demo-Version?"
+        '
+        'chkDemo
+        '
+        Me.chkDemo.AutoSize = True
+        Me.chkDemo.Enabled = False
+        Me.chkDemo.Location = New System.Drawing.Point(98, 46)
+        Me.chkDemo.Name = "chkDemo"
+        Me.chkDemo.Size = New System.Drawing.Size(15, 14)
+        Me.chkDemo.TabIndex = 12
+        Me.chkDemo.UseVisualStyleBackColor = True
+        '
+        'lblGueltig
+        '
+        Me.lblGueltig.AutoSize = True
+        Me.lblGueltig.Location = New System.Drawing.Point(7, 20)
+        Me.lblGueltig.Name = "lblGueltig"
+        Me.lblGueltig.Size = New System.Drawing.Size(38, 13)
+        Me.lblGueltig.TabIndex = 11
+        Me.lblGueltig.Text = "gültig?"
+        '
+        'chkGueltig
+        '
+        Me.chkGueltig.AutoSize = True
+        Me.chkGueltig.Enabled = False
+        Me.chkGueltig.Location = New System.Drawing.Point(98, 20)
+        Me.chkGueltig.Name = "chkGueltig"
+        Me.chkGueltig.Size = New System.Drawing.Size(15, 14)
+        Me.chkGueltig.TabIndex = 10
+        Me.chkGueltig.UseVisualStyleBackColor = True
+        '
+        'btnOrder
+        '
+        Me.btnOrder.Location = New System.Drawing.Point(11, 227)
+        Me.btnOrder.Name = "btnOrder"
+        Me.btnOrder.Size = New System.Drawing.Size(135, 25)
+        Me.btnOrder.TabIndex = 2
+        Me.btnOrder.Text = "&Anfordern"
+        Me.ttLicense.SetToolTip(Me.btnOrder, "Registrierung der E-Mail-Adresse für Serienbrief_PDF per E-Mail anfordern")
+        Me.btnOrder.UseVisualStyleBackColor = True
+        '
+        'btnCheckHardwareLicense
+        '
+        Me.btnCheckHardwareLicense.Location = New System.Drawing.Point(174, 227)
+        Me.btnCheckHardwareLicense.Name = "btnCheckHardwareLicense"
+        Me.btnCheckHardwareLicense.Size = New System.Drawing.Size(135, 25)
+        Me.btnCheckHardwareLicense.TabIndex = 3
+        Me.btnCheckHardwareLicense.Text = "&Hardware-Lizenz prüfen"
+        Me.ttLicense.SetToolTip(Me.btnCheckHardwareLicense, "Hardware-Lizenz prüfen und anzeigen")
+        Me.btnCheckHardwareLicense.UseVisualStyleBackColor = True
+        Me.btnCheckHardwareLicense.Visible = False
+        '
+        'frmLizenzUser
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+        Me.BackColor = System.Drawing.SystemColors.ControlLightLight
+        Me.ClientSize = New System.Drawing.Size(499, 269)
+        Me.Controls.Add(Me.btnCheckHardwareLicense)
+        Me.Controls.Add(Me.btnOrder)
+        Me.Controls.Add(Me.gboLizenzcode)
+        Me.Controls.Add(Me.btnCancel)
+        Me.Controls.Add(Me.gboLizenznehmer)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.KeyPreview = True
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "frmLizenzUser"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Lizenzinformationen"
+        Me.gboLizenznehmer.ResumeLayout(False)
+        Me.gboLizenznehmer.PerformLayout()
+        Me.gboLizenzcode.ResumeLayout(False)
+        Me.gboLizenzcode.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents gboLizenznehmer As System.Windows.Forms.GroupBox
+    Friend WithEvents tboLizenznehmer As System.Windows.Forms.TextBox
+    Friend WithEvents lblLizenznehmer As System.Windows.Forms.Label
+    Friend WithEvents tboOrt As System.Windows.Forms.TextBox
+    Friend WithEvents lblOrt As System.Windows.Forms.Label
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
+    Friend WithEvents ofdLicense As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents gboLizenzcode As System.Windows.Forms.GroupBox
+    Friend WithEvents lblGueltig As System.Windows.Forms.Label
+    Friend WithEvents chkGueltig As System.Windows.Forms.CheckBox
+    Friend WithEvents btnOrder As System.Windows.Forms.Button
+    Friend WithEvents ttLicense As System.Windows.Forms.ToolTip
+    Friend WithEvents lblDemo As System.Windows.Forms.Label
+    Friend WithEvents chkDemo As System.Windows.Forms.CheckBox
+    Friend WithEvents tboEmailAddress As System.Windows.Forms.TextBox
+    Friend WithEvents lblEmailAddress As System.Windows.Forms.Label
+    Friend WithEvents btnCheckHardwareLicense As Button
+End Class
