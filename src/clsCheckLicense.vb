@@ -578,7 +578,7 @@ Public Class clsCheckLicense
             Using mobjClient As New HttpClient
                 Try
                     Using mResponse As HttpResponseMessage =
-                    Await mobjClient.PostAsync("https://license-service.example/api/GetLicenseVersionSerienbriefPdf?code=YOUR_FUNCTION_KEY", mcntStringContent)
+                    Await mobjClient.PostAsync(If(Environment.GetEnvironmentVariable("SERIENBRIEF_PDF_LICENSE_URL"), "https://license-service.example/api/GetLicenseVersionSerienbriefPdf?code=YOUR_FUNCTION_KEY"), mcntStringContent)
                         Using mContent As HttpContent = mResponse.Content
                             Dim mstrResult As String = Await mContent.ReadAsStringAsync()
 

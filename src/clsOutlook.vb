@@ -96,12 +96,10 @@ Public Class clsOutlook
         End Try
 
         If (_outlookApp Is Nothing) Then
-            ' Starts Outlook from its class ID when no running instance was found; failure again
+            ' Starts Outlook from its ProgID when no running instance was found; failure again
             ' falls through to the check below.
             Try
-                _outlookApp = CType(
-                Activator.CreateInstance(Marshal.GetTypeFromCLSID(New Guid("0006F03A-0000-0000-C000-000000000046"))),
-                outl.Application)
+                _outlookApp = CType(CreateObject(_cOutlookApplication), outl.Application)
             Catch ex As Exception
             End Try
         End If

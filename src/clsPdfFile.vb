@@ -281,7 +281,113 @@ Public Class clsPdfFile
 
 #End Region
 
+#Region "Public Methods"
+
+    ''' <summary>
+    ''' Writes one PDF file per record from FromRecord to ToRecord (in either order), or for the
+    ''' active record only. A record with an empty value for a placeholder gets no PDF. While the
+    ''' licence is not valid, at most MaxFiles new PDF files are written.
+    ''' </summary>
+    Public Sub CreatePdfFiles()
+
+        Dim DataSource As Word.MailMergeDataSource = _doc.MailMerge.DataSource
+        Dim Records As New List(Of Integer)
+        Dim StrFilename As String
+        Dim Counter As Integer
+
+        If _IsCurrentRecord Then
+            Records.Add(DataSource.ActiveRecord)
+        Else
+            For Record As Integer = Math.Min(_FromRecord, _ToRecord) To Math.Max(_FromRecord, _ToRecord)
+                Records.Add(Record)
+            Next
+        End If
+
+        For Each Record As Integer In Records
+
+            ' Demo-Version: nur MaxFiles neue PDF-Dateien
+            If pLicenseState <> enLicenseState.Valid AndAlso _CountFilesCreated >= _MaxFiles Then Exit For
+
+            DataSource.ActiveRecord = Record
+            _PlaceholdersDirectoryValues = GetPlaceholderValues(DataSource, _PlaceholdersDirectory)
+            _PlaceholdersFilenameValues = GetPlaceholderValues(DataSource, _PlaceholdersFilename)
+            StrFilename = Nothing
+
+            If _PlaceholdersDirectoryValues.Concat(_PlaceholdersFilenameValues).Any(Function(Value) String.IsNullOrEmpty(Value)) Then
+                _CountMissingValuesForPlaceholders += 1
+            Else
+                StrFilename = GetFilenamePdf(Nothing)
+                If StrFilename Is Nothing Then
+                    _CountErrors += 1
+                ElseIf Not _CreateNewPdfFile Then
+                    _CountFilesSkipped += 1
+                Else
+                    CreatePdfFile(Record, StrFilename)
+                    _CountFilesCreated += 1
+                End If
+            End If
+
+            Counter += 1
+            If _WithSerienmail Then AddSerienmailRow(DataSource, Counter, StrFilename)
+
+            RaiseEvent DocumentChecked(Counter)
+
+        Next
+
+    End Sub
+
+#End Region
+
 #Region "Private Methods"
+
+    Private Function GetPlaceholderValues(DataSource As Word.MailMergeDataSource, Placeholders As List(Of String)) As List(Of String)
+
+        Dim Values As New List(Of String)
+
+        If Placeholders IsNot Nothing Then
+            For Each Placeholder As String In Placeholders
+                Values.Add(DataSource.DataFields(Placeholder).Value)
+            Next
+        End If
+
+        Return Values
+
+    End Function
+
+    ''' <summary>
+    ''' Merges the one record into a new document, exports it as PDF and closes it unsaved.
+    ''' </summary>
+    Private Sub CreatePdfFile(Record As Integer, Filename As String)
+
+        Dim MergedDocument As Word.Document
+
+        With _doc.MailMerge
+            .Destination = Word.WdMailMergeDestination.wdSendToNewDocument
+            .DataSource.FirstRecord = Record
+            .DataSource.LastRecord = Record
+            .Execute(Pause:=False)
+        End With
+
+        MergedDocument = _doc.Application.ActiveDocument
+        MergedDocument.ExportAsFixedFormat(OutputFileName:=Filename, ExportFormat:=Word.WdExportFormat.wdExportFormatPDF, OpenAfterExport:=_ShowPdfFile)
+        MergedDocument.Close(SaveChanges:=Word.WdSaveOptions.wdDoNotSaveChanges)
+
+    End Sub
+
+    ''' <summary>
+    ''' Row Row of ValuesSerienmail: the values of the fields named in row 0, and the PDF file in
+    ''' the last column (Anlage1).
+    ''' </summary>
+    Private Sub AddSerienmailRow(DataSource As Word.MailMergeDataSource, Row As Integer, Filename As String)
+
+        Dim LastColumn As Integer = _ValuesSerienmail.GetUpperBound(1)
+
+        For Column As Integer = 0 To LastColumn - 1
+            _ValuesSerienmail(Row, Column) = DataSource.DataFields(CStr(_ValuesSerienmail(0, Column))).Value
+        Next
+        _ValuesSerienmail(Row, LastColumn) = Filename
+
+    End Sub
 
     ''' <summary>
     ''' Returns Nothing when the directory cannot be found or created. Otherwise tries the plain

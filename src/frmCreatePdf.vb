@@ -279,9 +279,9 @@ Public Class frmCreatePdf
             ' column names below come from the properties of clsMailmergeField.
             .DataSource = _MailmergeFieldNames
 
-            .Columns("Fieldname").ReadOnly = True
-            .Columns("Fieldname").Width = 200
-            .Columns("Fieldname").HeaderText = "Feldname"
+            .Columns("FieldName").ReadOnly = True
+            .Columns("FieldName").Width = 200
+            .Columns("FieldName").HeaderText = "Feldname"
             .Columns("CaptionSerienmail").Width = 200
             .Columns("CaptionSerienmail").HeaderText = "Feldname Serienmail"
             .Columns("ApplyFieldToSerienmail").Width = 110

@@ -1,0 +1,47 @@
+'------------------------------------------------------------------------------
+' The strongly typed access to My Project\Resources.resx.
+'------------------------------------------------------------------------------
+
+Namespace My.Resources
+
+    <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),
+     Global.Microsoft.VisualBasic.HideModuleNameAttribute()>
+    Friend Module Resources
+
+        Private resourceMan As Global.System.Resources.ResourceManager
+
+        Private resourceCulture As Global.System.Globalization.CultureInfo
+
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If Object.ReferenceEquals(resourceMan, Nothing) Then
+                    resourceMan = New Global.System.Resources.ResourceManager("Serienbrief_PDF.Resources", GetType(Resources).Assembly)
+                End If
+                Return resourceMan
+            End Get
+        End Property
+
+        Friend Property Culture() As Global.System.Globalization.CultureInfo
+            Get
+                Return resourceCulture
+            End Get
+            Set(ByVal value As Global.System.Globalization.CultureInfo)
+                resourceCulture = value
+            End Set
+        End Property
+
+        Friend ReadOnly Property IT_Service_telnodex_Logo() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("IT_Service_telnodex_Logo", resourceCulture), System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property openfolderHS() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("openfolderHS", resourceCulture), System.Drawing.Bitmap)
+            End Get
+        End Property
+
+    End Module
+
+End Namespace
