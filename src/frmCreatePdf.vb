@@ -122,6 +122,10 @@ Public Class frmCreatePdf
 
 #Region "Methods"
     Private Sub InitializeControls()
+        ' Mono opens its own edit menu on a text box whose ContextMenu is left empty, even with a
+        ' ContextMenuStrip set; clearing it lets cmsPlaceholder open there, as on Windows.
+        tboOrdner.ContextMenu = Nothing
+        tboDateiname.ContextMenu = Nothing
     End Sub
     Private Sub SetDefaults()
         tboOrdner.Text = clsFunctions.GetPersonalFolder()
