@@ -70,11 +70,13 @@ Friend Module Helpers
     End Function
 
     ''' <summary>
-    ''' Runs Show (which opens a modal dialog) and hands each step the dialog it waits for, while
-    ''' the dialogs' message loops run. Fails when a step finds no dialog in time.
+    ''' Runs Show (which opens a modal dialog) and hands each step the dialog it waits for, once
+    ''' that dialog is the newest one shown. A step runs from the dialog's message loop, not from
+    ''' the timer, so that a dialog it opens gets the next step. Fails when a step finds no dialog.
     ''' </summary>
     Friend Sub Run(Show As Action, ParamArray Steps As DialogStep())
         Dim Index As Integer
+        Dim Posted As Boolean
         Dim Failure As Exception = Nothing
         Dim Deadline = DateTime.Now.AddSeconds(30)
         Dim Timer As New Timer With {.Interval = 50}
@@ -83,19 +85,24 @@ Friend Module Helpers
                 Dim Dialogs = Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible AndAlso f.Modal).ToList()
                 If DateTime.Now > Deadline Then
                     If Failure Is Nothing AndAlso Index < Steps.Length Then Failure = New TimeoutException("Kein passender Dialog für Schritt " & (Index + 1) & ": " & String.Join(", ", Dialogs.Select(Function(f) f.GetType().Name)))
-                    Dialogs.ForEach(Sub(f) f.Close())
+                    Dialogs.ForEach(Sub(f) f.DialogResult = DialogResult.Cancel)
                     Return
                 End If
-                If Index >= Steps.Length OrElse Failure IsNot Nothing Then Return
-                Dim Shown = Dialogs.LastOrDefault(Function(f) Steps(Index).Matches(f))
-                If Shown Is Nothing Then Return
+                Dim Shown = Dialogs.LastOrDefault()
+                If Index >= Steps.Length OrElse Failure IsNot Nothing OrElse Posted OrElse Shown Is Nothing OrElse Not Steps(Index).Matches(Shown) Then Return
+                Dim Current = Steps(Index)
                 Index += 1
-                Try
-                    Steps(Index - 1).Act(Shown)
-                Catch ex As Exception
-                    Failure = ex
-                    Deadline = DateTime.Now
-                End Try
+                Posted = True
+                Shown.BeginInvoke(New MethodInvoker(
+                    Sub()
+                        Posted = False
+                        Try
+                            Current.Act(Shown)
+                        Catch ex As Exception
+                            Failure = ex
+                            Deadline = DateTime.Now
+                        End Try
+                    End Sub))
             End Sub
         Timer.Start()
         Try
