@@ -66,25 +66,14 @@ Namespace System.Management
     End Class
 
     Public Class PropertyData
-        Private ReadOnly _Name As String
-        Private ReadOnly _Value As Object
-
         Friend Sub New(Name As String, Value As Object)
-            _Name = Name
-            _Value = Value
+            Me.Name = Name
+            Me.Value = Value
         End Sub
 
         Public ReadOnly Property Name As String
-            Get
-                Return _Name
-            End Get
-        End Property
 
         Public ReadOnly Property Value As Object
-            Get
-                Return _Value
-            End Get
-        End Property
     End Class
 
 End Namespace

@@ -64,21 +64,15 @@ Namespace Microsoft.Office.Interop.Outlook
     End Class
 
     Public Class Account
-        Private ReadOnly _SmtpAddress As String
-
         Friend Sub New(SmtpAddress As String)
-            _SmtpAddress = SmtpAddress
+            Me.SmtpAddress = SmtpAddress
         End Sub
 
         Public ReadOnly Property SmtpAddress As String
-            Get
-                Return _SmtpAddress
-            End Get
-        End Property
 
         Public ReadOnly Property DisplayName As String
             Get
-                Return _SmtpAddress
+                Return SmtpAddress
             End Get
         End Property
     End Class

@@ -242,17 +242,11 @@ Namespace Microsoft.Office.Interop.Word
     End Class
 
     Public Class Template
-        Private ReadOnly _FullName As String
-
         Friend Sub New(FullName As String)
-            _FullName = FullName
+            Me.FullName = FullName
         End Sub
 
         Public ReadOnly Property FullName As String
-            Get
-                Return _FullName
-            End Get
-        End Property
     End Class
 
     Public Class Range
@@ -346,17 +340,11 @@ Namespace Microsoft.Office.Interop.Word
     End Class
 
     Public Class MailMergeFields
-        Private ReadOnly _Count As Integer
-
         Friend Sub New(Count As Integer)
-            _Count = Count
+            Me.Count = Count
         End Sub
 
         Public ReadOnly Property Count As Integer
-            Get
-                Return _Count
-            End Get
-        End Property
     End Class
 
     ''' <summary>A CSV file read whole: the header row gives the field names.</summary>
@@ -459,17 +447,11 @@ Namespace Microsoft.Office.Interop.Word
     End Class
 
     Public Class MailMergeFieldName
-        Private ReadOnly _Name As String
-
         Friend Sub New(Name As String)
-            _Name = Name
+            Me.Name = Name
         End Sub
 
         Public ReadOnly Property Name As String
-            Get
-                Return _Name
-            End Get
-        End Property
     End Class
 
     Public Class MailMergeDataFields
@@ -499,25 +481,14 @@ Namespace Microsoft.Office.Interop.Word
     End Class
 
     Public Class MailMergeDataField
-        Private ReadOnly _Name As String
-        Private ReadOnly _Value As String
-
         Friend Sub New(Name As String, Value As String)
-            _Name = Name
-            _Value = Value
+            Me.Name = Name
+            Me.Value = Value
         End Sub
 
         Public ReadOnly Property Name As String
-            Get
-                Return _Name
-            End Get
-        End Property
 
         Public ReadOnly Property Value As String
-            Get
-                Return _Value
-            End Get
-        End Property
     End Class
 
     ''' <summary>A minimal PDF: one page per text, Helvetica 11 pt, WinAnsi (Latin-1) text.</summary>
