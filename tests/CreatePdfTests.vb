@@ -92,19 +92,21 @@ Public Class CreatePdfTests
     End Sub
 
     <Fact>
-    Public Sub RecordWithoutValueForAPlaceholder_GetsNoPdf()
+    Public Sub RecordWithoutValueForAPlaceholderOrWithoutFolder_GetsNoPdf()
         Dim Word = StartWord(MainDocument, NewDataSource("Anna;Becker;Lindenweg 3;10115;Berlin;a@example.org;R-1;1,00",
                                                          "Jan;Kurz;Feldweg 1;12345;;j@example.org;R-2;2,00",
-                                                         "Eva;Lang;Ring 2;20095;Hamburg;e@example.org;R-3;3,00"))
+                                                         "Eva;Lang;Ring 2;20095;Hamburg;e@example.org;R-3;3,00",
+                                                         "Uwe;Ohne;Weg 4;50667;Köln;u@example.org;R-4;4,00"))
         Dim Folder = NewFolder()
+        File.WriteAllText(Path.Combine(Folder, "Köln"), "kein Ordner")
 
         Run(Sub() Word.Host.Click("btnCreatePdf"), OnDialog(Of frmCreatePdf)(
             Sub(f)
-                Assert.Equal(Counters(2, 0, 1), Start(f, Path.Combine(Folder, "<Ort>"), "<Nachname>.pdf"))
+                Assert.Equal(Counters(2, 0, 1) & NL & "Anzahl nicht generierter Dateinamen: 1", Start(f, Path.Combine(Folder, "<Ort>"), "<Nachname>.pdf"))
                 f.Close()
             End Sub))
 
-        Assert.Equal({"Berlin/Becker.pdf", "Hamburg/Lang.pdf"}, FileNames(Folder))
+        Assert.Equal({"Berlin/Becker.pdf", "Hamburg/Lang.pdf", "Köln"}, FileNames(Folder))
     End Sub
 
     <Fact>
