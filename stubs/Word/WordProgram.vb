@@ -38,7 +38,7 @@ Public Class frmWord
     Inherits Form
 
     Private ReadOnly _Application As Word.Application
-    Private ReadOnly _Text As New TextBox With {.Name = "tboDocument", .Multiline = True, .ReadOnly = True, .Dock = DockStyle.Fill, .ScrollBars = ScrollBars.Both, .BackColor = Drawing.Color.White, .Font = New Drawing.Font(Drawing.FontFamily.GenericSansSerif, 11)}
+    Private ReadOnly _Text As New TextBox With {.Name = "tboDocument", .Multiline = True, .ReadOnly = True, .TabStop = False, .Dock = DockStyle.Fill, .ScrollBars = ScrollBars.Both, .BackColor = Drawing.Color.White, .Font = New Drawing.Font(Drawing.FontFamily.GenericSansSerif, 11)}
 
     Public Sub New(Application As Word.Application, Host As AddInHost)
         _Application = Application
