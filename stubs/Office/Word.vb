@@ -67,6 +67,22 @@ Namespace Microsoft.Office.Interop.Word
         wdPromptToSaveChanges = -2
     End Enum
 
+    ''' <summary>What the collections share: Count and For Each.</summary>
+    Public MustInherit Class ItemCollection(Of T)
+        Implements IEnumerable
+        Protected ReadOnly Items As New List(Of T)
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Items.Count
+            End Get
+        End Property
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return Items.GetEnumerator()
+        End Function
+    End Class
+
     Public Class Application
         Private ReadOnly _Documents As New Documents(Me)
 
@@ -100,25 +116,18 @@ Namespace Microsoft.Office.Interop.Word
     End Class
 
     Public Class Documents
-        Implements IEnumerable
+        Inherits ItemCollection(Of Document)
         Private ReadOnly _Application As Application
-        Private ReadOnly _Items As New List(Of Document)
         Private _NewDocumentCounter As Integer
 
         Friend Sub New(Application As Application)
             _Application = Application
         End Sub
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _Items.Count
-            End Get
-        End Property
-
         ''' <summary>1-based; the last one is the active document.</summary>
         Default Public ReadOnly Property Item(Index As Object) As Document
             Get
-                Return _Items(CInt(Index) - 1)
+                Return Items(CInt(Index) - 1)
             End Get
         End Property
 
@@ -134,19 +143,15 @@ Namespace Microsoft.Office.Interop.Word
         End Function
 
         Private Function Insert(Doc As Document) As Document
-            _Items.Add(Doc)
+            Items.Add(Doc)
             _Application.OnDocumentChange()
             Return Doc
         End Function
 
         Friend Sub Remove(Doc As Document)
-            _Items.Remove(Doc)
+            Items.Remove(Doc)
             _Application.OnDocumentChange()
         End Sub
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _Items.GetEnumerator()
-        End Function
     End Class
 
     Public Class Document
@@ -265,24 +270,13 @@ Namespace Microsoft.Office.Interop.Word
 
     ''' <summary>The fields of a document: one merge field per «FieldName».</summary>
     Public Class Fields
-        Implements IEnumerable
-        Private ReadOnly _Items As New List(Of Field)
+        Inherits ItemCollection(Of Field)
 
         Friend Sub New(CountMergeFields As Integer)
             For i As Integer = 1 To CountMergeFields
-                _Items.Add(New Field)
+                Items.Add(New Field)
             Next
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _Items.Count
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _Items.GetEnumerator()
-        End Function
     End Class
 
     Public Class Field
@@ -428,22 +422,11 @@ Namespace Microsoft.Office.Interop.Word
     End Class
 
     Public Class MailMergeFieldNames
-        Implements IEnumerable
-        Private ReadOnly _Items As List(Of MailMergeFieldName)
+        Inherits ItemCollection(Of MailMergeFieldName)
 
         Friend Sub New(Names As String())
-            _Items = Names.Select(Function(n) New MailMergeFieldName(n)).ToList()
+            Items.AddRange(Names.Select(Function(n) New MailMergeFieldName(n)))
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _Items.Count
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _Items.GetEnumerator()
-        End Function
     End Class
 
     Public Class MailMergeFieldName
@@ -455,27 +438,21 @@ Namespace Microsoft.Office.Interop.Word
     End Class
 
     Public Class MailMergeDataFields
-        Private ReadOnly _Items As List(Of MailMergeDataField)
+        Inherits ItemCollection(Of MailMergeDataField)
 
         Friend Sub New(Items As List(Of MailMergeDataField))
-            _Items = Items
+            Me.Items.AddRange(Items)
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _Items.Count
-            End Get
-        End Property
 
         ''' <summary>By field name, or by number from 1.</summary>
         Default Public ReadOnly Property Item(Index As Object) As MailMergeDataField
             Get
                 If TypeOf Index Is String Then
-                    Dim Found = _Items.FirstOrDefault(Function(f) String.Equals(f.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
+                    Dim Found = Items.FirstOrDefault(Function(f) String.Equals(f.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
                     If Found Is Nothing Then Throw New ArgumentException("Das angeforderte Element existiert nicht: " & CStr(Index))
                     Return Found
                 End If
-                Return _Items(CInt(Index) - 1)
+                Return Items(CInt(Index) - 1)
             End Get
         End Property
     End Class
