@@ -283,6 +283,9 @@ Public Class frmCreatePdf
             ' column names below come from the properties of clsMailmergeField.
             .DataSource = _MailmergeFieldNames
 
+            ' Mono makes every column bound to a plain List read-only; the user edits these two.
+            .Columns("CaptionSerienmail").ReadOnly = False
+            .Columns("ApplyFieldToSerienmail").ReadOnly = False
             .Columns("FieldName").ReadOnly = True
             .Columns("FieldName").Width = 200
             .Columns("FieldName").HeaderText = "Feldname"

@@ -143,6 +143,18 @@ Public Class CreatePdfTests
         Assert.Equal(2, Range.CountFilesCreated)
     End Sub
 
+    Private Shared Sub EditCell(Grid As DataGridView, Cell As DataGridViewCell, Value As Object)
+        Grid.CurrentCell = Cell
+        Assert.True(Grid.BeginEdit(True), "Die Zelle nimmt keine Eingabe an.")
+        If TypeOf Cell Is DataGridViewCheckBoxCell Then
+            CType(Cell, DataGridViewCheckBoxCell).EditingCellFormattedValue = Value
+            Grid.NotifyCurrentCellDirty(True)
+        Else
+            Grid.EditingControl.Text = CStr(Value)
+        End If
+        Grid.EndEdit()
+    End Sub
+
     <Fact>
     Public Sub ExcelWorkbook_ListsTheTickedFieldsUnderTheirCaptionsWithThePdfInAnlage1()
         Dim Word = StartWord(MainDocument, DataSource)
@@ -151,9 +163,11 @@ Public Class CreatePdfTests
 
         Run(Sub() Word.Host.Click("btnCreatePdf"), OnDialog(Of frmCreatePdf)(
             Sub(f)
-                For Each Field In CType(f.dgvFields.DataSource, List(Of clsMailmergeField))
-                    Field.ApplyFieldToSerienmail = Field.FieldName = "Nachname" OrElse Field.FieldName = "Email"
-                    If Field.FieldName = "Email" Then Field.CaptionSerienmail = "E-Mail"
+                ' Edited in the grid as the user types and clicks: the cell made current, edited, committed.
+                For Each Row As DataGridViewRow In f.dgvFields.Rows
+                    Dim Name = CStr(Row.Cells("FieldName").Value)
+                    If Name = "Email" Then EditCell(f.dgvFields, Row.Cells("CaptionSerienmail"), "E-Mail")
+                    If Name <> "Nachname" AndAlso Name <> "Email" Then EditCell(f.dgvFields, Row.Cells("ApplyFieldToSerienmail"), False)
                 Next
                 f.chkExcelWorkbook.Checked = True
                 Message = Start(f, Folder, "<Nachname>.pdf")
