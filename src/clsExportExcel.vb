@@ -89,9 +89,9 @@ Public Class clsExportExcel
 
         If Not _excWsh Is Nothing Then
 
-            ' With only A1 used, End(xlToRight) from A1 would jump to the sheet's last column, so
-            ' the single cell is bolded instead.
-            If _excWsh.UsedRange.Cells.Count > 1 Then
+            ' With only column A used, End(xlToRight) from A1 would jump to the sheet's last
+            ' column, so the single cell is bolded instead.
+            If _excWsh.UsedRange.Columns.Count > 1 Then
 
                 _excWsh.Range(_excWsh.Range(_cFirstCell), _excWsh.Range(_cFirstCell).End(Excel.XlDirection.xlToRight)).Font.Bold = True
 

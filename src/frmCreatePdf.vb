@@ -311,7 +311,11 @@ Public Class frmCreatePdf
                             ' _PlaceholdersDirectory when the folder contains tags. CreatePdfFiles
                             ' hands both lists on, so these checks must run first.
                             If CheckPlaceholders(tboDateiname.Text, True) Then
-                                If chkExcelWorkbook.Checked Then
+                                ' The From/To boxes may be left empty while typing, but the range
+                                ' is converted below and in CreatePdfFiles.
+                                If rdbFromTo.Checked AndAlso (tboFrom.TextLength = 0 OrElse tboTo.TextLength = 0) Then
+                                    ErrorMessage = "Geben Sie bitte den ersten und den letzten Datensatz an."
+                                ElseIf chkExcelWorkbook.Checked Then
                                     ' Besides counting, this rebuilds _arrSerienmail and
                                     ' _SerienmailColumns, so it has to run before CreatePdfFiles
                                     ' passes the array on.

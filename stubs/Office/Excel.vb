@@ -179,6 +179,7 @@ Namespace Microsoft.Office.Interop.Excel
     Public Class Range
         Private ReadOnly _Sheet As Worksheet
         Private ReadOnly _Row, _Column, _LastRow, _LastColumn As Integer
+        Private _IsColumns As Boolean
         Private Const _cMaxRows As Integer = 1048576
         Private Const _cMaxColumns As Integer = 16384
 
@@ -214,21 +215,17 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
+        ''' <summary>The cells, or for the range that Columns gives, its columns.</summary>
         Public ReadOnly Property Count As Integer
             Get
+                If _IsColumns Then Return _LastColumn - _Column + 1
                 Return (_LastRow - _Row + 1) * (_LastColumn - _Column + 1)
-            End Get
-        End Property
-
-        Public ReadOnly Property Cells As Range
-            Get
-                Return Me
             End Get
         End Property
 
         Public ReadOnly Property Columns As Range
             Get
-                Return Me
+                Return New Range(_Sheet, _Row, _Column, _LastRow, _LastColumn) With {._IsColumns = True}
             End Get
         End Property
 
