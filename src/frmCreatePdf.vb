@@ -54,7 +54,7 @@ Public Class frmCreatePdf
     End Sub
 
     Private Sub btnStart_Click(sender As Object, e As EventArgs) Handles btnStart.Click
-        If ChecKEingaben() Then
+        If CheckEingaben() Then
             ' The settings are stored before creation starts, so they are kept even if creation
             ' fails.
             WriteRegistrySettings()
@@ -84,11 +84,11 @@ Public Class frmCreatePdf
 
     End Sub
     Private Sub rdbAllRecords_CheckedChanged(sender As Object, e As EventArgs) Handles rdbAllRecords.CheckedChanged
-        ResetTextboxesFormTo(rdbAllRecords)
+        ResetTextboxesFromTo(rdbAllRecords)
     End Sub
 
     Private Sub rdbCurrentRecord_CheckedChanged(sender As Object, e As EventArgs) Handles rdbCurrentRecord.CheckedChanged
-        ResetTextboxesFormTo(rdbCurrentRecord)
+        ResetTextboxesFromTo(rdbCurrentRecord)
     End Sub
 
     Private Sub rdbFromTo_CheckedChanged(sender As Object, e As EventArgs) Handles rdbFromTo.CheckedChanged
@@ -217,19 +217,19 @@ Public Class frmCreatePdf
         Return Counter
     End Function
     Private Sub GetMailmergeInfo()
-        Dim _InfoDocument As New clsInfoDocument(_doc)
+        Dim InfoDocument As New clsInfoDocument(_doc)
 
-        With _InfoDocument
+        With InfoDocument
             .GetAttachedTemplateInfo()
             .GetDocumentInfo()
             .GetMailMergeInfo()
         End With
         Try
 
-            tboDatenquelle.Text = _InfoDocument.Datasource
-            tboAbfrage.Text = _InfoDocument.DatasourceQueryString
-            tboAnzahlFelder.Text = _InfoDocument.DatafieldsCount.ToString
-            _CountRecords = _InfoDocument.CountRecords
+            tboDatenquelle.Text = InfoDocument.Datasource
+            tboAbfrage.Text = InfoDocument.DatasourceQueryString
+            tboAnzahlFelder.Text = InfoDocument.DatafieldsCount.ToString
+            _CountRecords = InfoDocument.CountRecords
             tboCountRecords.Text = _CountRecords.ToString
 
         Catch ex As Exception
@@ -267,7 +267,7 @@ Public Class frmCreatePdf
         End With
         Return IsValid
     End Function
-    Private Sub ResetTextboxesFormTo(ByRef rdb As RadioButton)
+    Private Sub ResetTextboxesFromTo(ByRef rdb As RadioButton)
         If rdb.Checked Then
             tboFrom.Text = Nothing
             tboTo.Text = Nothing
@@ -297,7 +297,7 @@ Public Class frmCreatePdf
         End With
 
     End Sub
-    Private Function ChecKEingaben() As Boolean
+    Private Function CheckEingaben() As Boolean
         Dim IsValid As Boolean = False
         Dim ErrorMessage As String = Nothing
 
@@ -358,7 +358,7 @@ Public Class frmCreatePdf
     End Function
     Private Function CheckDirectory(Directory As String) As Boolean
         Dim ErrorMessage As String = Nothing
-        ' Cleared first so that an earlier failure is not reported again by ChecKEingaben.
+        ' Cleared first so that an earlier failure is not reported again by CheckEingaben.
         _ErrorMessage = Nothing
         Dim IsValid As Boolean
         ' A folder without tags must exist already. A folder with tags depends on each record, so
@@ -399,14 +399,14 @@ Public Class frmCreatePdf
             If posOpen >= 0 AndAlso posClose > posOpen Then
                 ' With nested tags such as "<a<b>" the name becomes "a<b", which matches no field
                 ' and fails.
-                Dim _PlaceholderName As String = Expression.Substring(posOpen + 1, posClose - posOpen - 1)
-                Dim result = _MailmergeFieldNames.Where(Function(m) m.FieldName = _PlaceholderName).Select(Function(m) m)
+                Dim PlaceholderName As String = Expression.Substring(posOpen + 1, posClose - posOpen - 1)
+                Dim result = _MailmergeFieldNames.Where(Function(m) m.FieldName = PlaceholderName)
                 If result.Count > 0 Then
-                    Dim _MailmergeField = result(0)
+                    Dim MailmergeField = result(0)
                     If ForFilename Then
-                        _PlaceholdersFilename.Add(_MailmergeField.FieldName)
+                        _PlaceholdersFilename.Add(MailmergeField.FieldName)
                     Else
-                        _PlaceholdersDirectory.Add(_MailmergeField.FieldName)
+                        _PlaceholdersDirectory.Add(MailmergeField.FieldName)
                     End If
                     ' Both searches continue after the close tag just handled. If a ">" comes
                     ' before the next "<", posClose ends up below posOpen and the loop ends as
@@ -514,7 +514,7 @@ Public Class frmCreatePdf
         Dim records As Integer
         Dim index As Integer
         _SerienmailColumns = New List(Of String)
-        Dim result = _MailmergeFieldNames.Where(Function(m) m.ApplyFieldToSerienmail).Select(Function(m) m)
+        Dim result = _MailmergeFieldNames.Where(Function(m) m.ApplyFieldToSerienmail)
         columns = result.Count
         records = GetCountRecords()
         ' VB array bounds are upper bounds, so this holds records + 1 rows and columns + 1
@@ -523,9 +523,9 @@ Public Class frmCreatePdf
         _arrSerienmail = New Object(records, columns) {}
 
         If result.Count > 0 Then
-            For Each _MailmergeField In result
-                _arrSerienmail(0, index) = _MailmergeField.FieldName
-                _SerienmailColumns.Add(_MailmergeField.CaptionSerienmail)
+            For Each MailmergeField In result
+                _arrSerienmail(0, index) = MailmergeField.FieldName
+                _SerienmailColumns.Add(MailmergeField.CaptionSerienmail)
                 index += 1
             Next
             _arrSerienmail(0, columns) = "Anlage1"
@@ -539,14 +539,14 @@ Public Class frmCreatePdf
         ElseIf rdbCurrentRecord.Checked Then
             Return 1
         Else
-            Dim d1 = CInt(tboTo.Text)
-            Dim d2 = CInt(tboFrom.Text)
+            Dim LastRecord = CInt(tboTo.Text)
+            Dim FirstRecord = CInt(tboFrom.Text)
             ' The range is counted inclusively in either direction: from 3 to 7 and from 7 to 3
             ' both give 5.
-            If d1 <= d2 Then
-                Return d2 - d1 + 1
+            If LastRecord <= FirstRecord Then
+                Return FirstRecord - LastRecord + 1
             Else
-                Return d1 - d2 + 1
+                Return LastRecord - FirstRecord + 1
             End If
 
         End If
@@ -555,8 +555,8 @@ Public Class frmCreatePdf
         ' _SerienmailColumns holds one caption per selected field plus "Anlage1". Its count
         ' matches the column count only after GetSelectedMailmergeFieldsForSerienmail has rebuilt
         ' the array.
-        Dim upperOne = _arrSerienmail.GetUpperBound(1) + 1
-        If _SerienmailColumns.Count = upperOne Then
+        Dim CountColumns = _arrSerienmail.GetUpperBound(1) + 1
+        If _SerienmailColumns.Count = CountColumns Then
             ' The loop stops before the last column, which already holds "Anlage1".
             For i As Integer = _arrSerienmail.GetLowerBound(1) To _arrSerienmail.GetUpperBound(1) - 1
                 _arrSerienmail(0, i) = _SerienmailColumns(i)
@@ -588,11 +588,11 @@ Public Class frmCreatePdf
     End Sub
 
     Private Sub InsertPlaceholderInTextbox(ByRef tbo As TextBox)
-        Dim _PlaceholderName As String = GetNameOfSelectedMailmergeFieldname()
-        If Not String.IsNullOrEmpty(_PlaceholderName) Then
+        Dim PlaceholderName As String = GetNameOfSelectedMailmergeFieldname()
+        If Not String.IsNullOrEmpty(PlaceholderName) Then
             ' The placeholder is inserted at the caret. Any selected text stays and ends up after
             ' it.
-            tbo.Text = tbo.Text.Insert(tbo.SelectionStart, _cOpenTag & _PlaceholderName & _cCloseTag)
+            tbo.Text = tbo.Text.Insert(tbo.SelectionStart, _cOpenTag & PlaceholderName & _cCloseTag)
 
         End If
     End Sub
@@ -602,9 +602,9 @@ Public Class frmCreatePdf
             If .RowCount > 0 Then
                 If Not .CurrentRow Is Nothing Then
                     ' The cast holds because the grid is bound to a List(Of clsMailmergeField).
-                    Dim _MailmergeField = CType(.CurrentRow.DataBoundItem, clsMailmergeField)
+                    Dim MailmergeField = CType(.CurrentRow.DataBoundItem, clsMailmergeField)
 
-                    Fieldname = _MailmergeField.FieldName
+                    Fieldname = MailmergeField.FieldName
                 End If
 
             End If
