@@ -131,7 +131,7 @@ Public Class clsInfoDocument
         If Not _Doc Is Nothing Then
 
             _DocumentName = _Doc.Name
-            _DocumentType = GetDocumenType(_Doc)
+            _DocumentType = GetDocumentType(_Doc)
 
         Else
 
@@ -152,8 +152,7 @@ Public Class clsInfoDocument
 
                 With _Doc
 
-                    ' State 0 means the document is not a mail-merge document.
-                    If Not .MailMerge.State = 0 Then
+                    If Not .MailMerge.State = Word.WdMailMergeState.wdNormalDocument Then
 
                         With .MailMerge
 
@@ -196,7 +195,7 @@ Public Class clsInfoDocument
 
 #Region "Private methods"
 
-    Private Function GetDocumenType(ByRef doc As Word.Document) As String
+    Private Function GetDocumentType(ByRef doc As Word.Document) As String
 
         Dim myResult As String = ""
 
@@ -204,7 +203,7 @@ Public Class clsInfoDocument
         ' types not listed below give "".
         Select Case doc.MailMerge.State
 
-            Case 0
+            Case Word.WdMailMergeState.wdNormalDocument
 
                 ' kein Serienbrief-Dokument
 

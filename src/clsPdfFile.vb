@@ -428,7 +428,7 @@ Public Class clsPdfFile
         If CanCreateDirectory Then
 
             ' Filename bestimmen
-            StrFilenamePdfWithoutDirectory = GetFilenamePfdfWithoutDirectory()
+            StrFilenamePdfWithoutDirectory = GetFilenamePdfWithoutDirectory()
 
             ' Postfix starts at 0, so the unnumbered name is always tried first. The loop ends
             ' only once a name is accepted; with the numbering option that is the first name not
@@ -469,7 +469,7 @@ Public Class clsPdfFile
     ''' at least as many entries as the placeholder list. CheckDirectoryOrFileName runs once on the
     ''' whole name after all substitutions.
     ''' </summary>
-    Private Function GetFilenamePfdfWithoutDirectory() As String
+    Private Function GetFilenamePdfWithoutDirectory() As String
 
         Dim StrFilename As String = Nothing
 

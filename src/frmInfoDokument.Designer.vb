@@ -38,7 +38,7 @@ Partial Class frmInfoDokument
         Me.lblDatenquelle = New System.Windows.Forms.Label()
         Me.gboDokument = New System.Windows.Forms.GroupBox()
         Me.tboDokumenttyp = New System.Windows.Forms.TextBox()
-        Me.Label1 = New System.Windows.Forms.Label()
+        Me.lblDokumenttyp = New System.Windows.Forms.Label()
         Me.btnOK = New System.Windows.Forms.Button()
         Me.gboAddIn = New System.Windows.Forms.GroupBox()
         Me.tboVersion = New System.Windows.Forms.TextBox()
@@ -246,7 +246,7 @@ Partial Class frmInfoDokument
         'gboDokument
         '
         Me.gboDokument.Controls.Add(Me.tboDokumenttyp)
-        Me.gboDokument.Controls.Add(Me.Label1)
+        Me.gboDokument.Controls.Add(Me.lblDokumenttyp)
         Me.gboDokument.Controls.Add(Me.tboDokumentname)
         Me.gboDokument.Controls.Add(Me.lblDokumentname)
         Me.gboDokument.Controls.Add(Me.tboDokumentvorlage)
@@ -271,16 +271,16 @@ Partial Class frmInfoDokument
         Me.tboDokumenttyp.Size = New System.Drawing.Size(508, 22)
         Me.tboDokumenttyp.TabIndex = 5
         '
-        'Label1
+        'lblDokumenttyp
         '
-        Me.Label1.AutoSize = True
-        Me.Label1.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label1.Location = New System.Drawing.Point(9, 87)
-        Me.Label1.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(87, 16)
-        Me.Label1.TabIndex = 4
-        Me.Label1.Text = "Dokumenttyp"
+        Me.lblDokumenttyp.AutoSize = True
+        Me.lblDokumenttyp.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblDokumenttyp.Location = New System.Drawing.Point(9, 87)
+        Me.lblDokumenttyp.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
+        Me.lblDokumenttyp.Name = "lblDokumenttyp"
+        Me.lblDokumenttyp.Size = New System.Drawing.Size(87, 16)
+        Me.lblDokumenttyp.TabIndex = 4
+        Me.lblDokumenttyp.Text = "Dokumenttyp"
         '
         'btnOK
         '
@@ -391,7 +391,7 @@ Partial Class frmInfoDokument
     Friend WithEvents lblTyp As Label
     Friend WithEvents gboDokument As GroupBox
     Friend WithEvents tboDokumenttyp As TextBox
-    Friend WithEvents Label1 As Label
+    Friend WithEvents lblDokumenttyp As Label
     Friend WithEvents tboVerbindung As TextBox
     Friend WithEvents lblVerbindung As Label
     Friend WithEvents tboCountRecords As TextBox

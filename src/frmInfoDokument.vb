@@ -55,9 +55,7 @@ Public Class frmInfoDokument
                 tboAnzahlFelder.Text = .DatafieldsCount.ToString
 
                 'Anzahl Datensätze
-                Dim cnt As Integer
-                cnt = .CountRecords
-                tboCountRecords.Text = cnt.ToString
+                tboCountRecords.Text = .CountRecords.ToString
             End With
         Catch ex As Exception
             ' If a Get call throws, no box gets filled. If CountRecords throws, every box above it

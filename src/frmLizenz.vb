@@ -338,7 +338,7 @@ Public Class frmLizenz
     ''' <summary>
     ''' KeyPreview is set on the form, so this handler sees keys while focus is in a child control.
     ''' </summary>
-    Private Sub frmBriefkopf_KeyPress(sender As Object, e As KeyPressEventArgs) Handles MyBase.KeyPress
+    Private Sub frmLizenz_KeyPress(sender As Object, e As KeyPressEventArgs) Handles MyBase.KeyPress
         ' CTRL-U to delete License File
         If e.KeyChar = Convert.ToChar(21) Then
             DeleteLicenseFile()

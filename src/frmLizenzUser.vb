@@ -217,7 +217,7 @@ Public Class frmLizenzUser
         tbo.SelectionStart = 0
     End Sub
 
-    Private Sub frmBriefkopf_KeyPress(sender As Object, e As KeyPressEventArgs) Handles MyBase.KeyPress
+    Private Sub frmLizenzUser_KeyPress(sender As Object, e As KeyPressEventArgs) Handles MyBase.KeyPress
         ' KeyPreview is set in the designer, so these keys arrive before the focused control sees
         ' them. The Backspace key also produces Chr(8).
         If e.KeyChar = Chr(8) Then
