@@ -202,7 +202,7 @@ Public Class clsExportExcel
 
                 Try
 
-                    _excWb = CType(_excApp.Workbooks.Add, Excel.Workbook)
+                    _excWb = _excApp.Workbooks.Add
                     _excWsh = CType(_excWb.Worksheets(1), Excel.Worksheet)
 
                     RaiseEvent WorkbookAdded()
